@@ -151,17 +151,17 @@ Public Class kreatorPoziomow
             Next
         Next
         If CheckBox1.Checked Then
-            grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height / 2, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height / 2)
-            grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width / 2, 0, DoubleBufferPanel1.Width / 2, DoubleBufferPanel1.Height)
+            grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height / 2.0F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height / 2.0F)
+            grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width / 2.0F, 0, DoubleBufferPanel1.Width / 2.0F, DoubleBufferPanel1.Height)
             ' Quarter lines are added only for boards taller than 30 rows, which means sizes 2, 3
             ' and 4.
             If ROW_COUNT > 30 Then
 
-                grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.25, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.25)
-                grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.25, 0, DoubleBufferPanel1.Width * 0.25, DoubleBufferPanel1.Height)
+                grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.25F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.25F)
+                grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.25F, 0, DoubleBufferPanel1.Width * 0.25F, DoubleBufferPanel1.Height)
 
-                grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.75, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.75)
-                grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.75, 0, DoubleBufferPanel1.Width * 0.75, DoubleBufferPanel1.Height)
+                grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.75F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.75F)
+                grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.75F, 0, DoubleBufferPanel1.Width * 0.75F, DoubleBufferPanel1.Height)
             End If
 
 
@@ -223,14 +223,14 @@ Public Class kreatorPoziomow
                 Next
             Next
             If CheckBox1.Checked Then
-                grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height / 2, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height / 2)
-                grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width / 2, 0, DoubleBufferPanel1.Width / 2, DoubleBufferPanel1.Height)
+                grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height / 2.0F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height / 2.0F)
+                grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width / 2.0F, 0, DoubleBufferPanel1.Width / 2.0F, DoubleBufferPanel1.Height)
                 If ROW_COUNT > 30 Then
-                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.25, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.25)
-                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.25, 0, DoubleBufferPanel1.Width * 0.25, DoubleBufferPanel1.Height)
+                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.25F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.25F)
+                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.25F, 0, DoubleBufferPanel1.Width * 0.25F, DoubleBufferPanel1.Height)
 
-                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.75, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.75)
-                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.75, 0, DoubleBufferPanel1.Width * 0.75, DoubleBufferPanel1.Height)
+                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.75F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.75F)
+                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.75F, 0, DoubleBufferPanel1.Width * 0.75F, DoubleBufferPanel1.Height)
                 End If
             End If
 
@@ -282,14 +282,14 @@ Public Class kreatorPoziomow
                 Next
             Next
             If CheckBox1.Checked Then
-                grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height / 2, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height / 2)
-                grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width / 2, 0, DoubleBufferPanel1.Width / 2, DoubleBufferPanel1.Height)
+                grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height / 2.0F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height / 2.0F)
+                grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width / 2.0F, 0, DoubleBufferPanel1.Width / 2.0F, DoubleBufferPanel1.Height)
                 If ROW_COUNT > 30 Then
-                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.25, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.25)
-                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.25, 0, DoubleBufferPanel1.Width * 0.25, DoubleBufferPanel1.Height)
+                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.25F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.25F)
+                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.25F, 0, DoubleBufferPanel1.Width * 0.25F, DoubleBufferPanel1.Height)
 
-                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.75, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.75)
-                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.75, 0, DoubleBufferPanel1.Width * 0.75, DoubleBufferPanel1.Height)
+                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.75F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.75F)
+                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.75F, 0, DoubleBufferPanel1.Width * 0.75F, DoubleBufferPanel1.Height)
                 End If
             End If
 
@@ -327,14 +327,14 @@ Public Class kreatorPoziomow
                 Next
             Next
             If CheckBox1.Checked Then
-                grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height / 2, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height / 2)
-                grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width / 2, 0, DoubleBufferPanel1.Width / 2, DoubleBufferPanel1.Height)
+                grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height / 2.0F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height / 2.0F)
+                grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width / 2.0F, 0, DoubleBufferPanel1.Width / 2.0F, DoubleBufferPanel1.Height)
                 If ROW_COUNT > 30 Then
-                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.25, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.25)
-                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.25, 0, DoubleBufferPanel1.Width * 0.25, DoubleBufferPanel1.Height)
+                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.25F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.25F)
+                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.25F, 0, DoubleBufferPanel1.Width * 0.25F, DoubleBufferPanel1.Height)
 
-                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.75, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.75)
-                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.75, 0, DoubleBufferPanel1.Width * 0.75, DoubleBufferPanel1.Height)
+                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.75F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.75F)
+                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.75F, 0, DoubleBufferPanel1.Width * 0.75F, DoubleBufferPanel1.Height)
                 End If
             End If
 
@@ -384,14 +384,14 @@ Public Class kreatorPoziomow
                 Next
             Next
             If CheckBox1.Checked Then
-                grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height / 2, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height / 2)
-                grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width / 2, 0, DoubleBufferPanel1.Width / 2, DoubleBufferPanel1.Height)
+                grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height / 2.0F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height / 2.0F)
+                grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width / 2.0F, 0, DoubleBufferPanel1.Width / 2.0F, DoubleBufferPanel1.Height)
                 If ROW_COUNT > 30 Then
-                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.25, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.25)
-                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.25, 0, DoubleBufferPanel1.Width * 0.25, DoubleBufferPanel1.Height)
+                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.25F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.25F)
+                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.25F, 0, DoubleBufferPanel1.Width * 0.25F, DoubleBufferPanel1.Height)
 
-                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.75, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.75)
-                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.75, 0, DoubleBufferPanel1.Width * 0.75, DoubleBufferPanel1.Height)
+                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.75F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.75F)
+                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.75F, 0, DoubleBufferPanel1.Width * 0.75F, DoubleBufferPanel1.Height)
                 End If
             End If
 
@@ -439,14 +439,14 @@ Public Class kreatorPoziomow
                 Next
             Next
             If CheckBox1.Checked Then
-                grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height / 2, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height / 2)
-                grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width / 2, 0, DoubleBufferPanel1.Width / 2, DoubleBufferPanel1.Height)
+                grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height / 2.0F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height / 2.0F)
+                grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width / 2.0F, 0, DoubleBufferPanel1.Width / 2.0F, DoubleBufferPanel1.Height)
                 If ROW_COUNT > 30 Then
-                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.25, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.25)
-                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.25, 0, DoubleBufferPanel1.Width * 0.25, DoubleBufferPanel1.Height)
+                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.25F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.25F)
+                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.25F, 0, DoubleBufferPanel1.Width * 0.25F, DoubleBufferPanel1.Height)
 
-                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.75, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.75)
-                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.75, 0, DoubleBufferPanel1.Width * 0.75, DoubleBufferPanel1.Height)
+                    grafikaplanszy.DrawLine(mojPedzel, 0, DoubleBufferPanel1.Height * 0.75F, DoubleBufferPanel1.Width, DoubleBufferPanel1.Height * 0.75F)
+                    grafikaplanszy.DrawLine(mojPedzel, DoubleBufferPanel1.Width * 0.75F, 0, DoubleBufferPanel1.Width * 0.75F, DoubleBufferPanel1.Height)
                 End If
             End If
 
