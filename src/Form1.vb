@@ -88,7 +88,7 @@ Public Class Form1
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Panel1.Visible = False
         ComboBox1.Enabled = False
-        MyBase.Select()
+        MyBase.Focus()
         initialize()
     End Sub
 
