@@ -207,7 +207,7 @@ Public Class dwGr
         Panel1.Visible = False
         ComboBox1.Enabled = False
         ' Focus moves to the form so its KeyDown handler receives the steering keys.
-        Me.Select()
+        Me.Focus()
         initialize()
 
     End Sub
@@ -215,10 +215,10 @@ Public Class dwGr
     Private Sub initSnakeGracz2()
         snakeGracz2 = New Collection()
 
-        ' Player 2 starts three cells in from the far corner; the row index is taken from
-        ' wielkoscGryY.
-        Dim x As Integer = wielkoscGryY - 3
-        Dim y As Integer = wielkoscGryX - 3
+        ' Player 2 starts three cells in from the far corner: row x from wielkoscGryX, column y
+        ' from wielkoscGryY.
+        Dim x As Integer = wielkoscGryX - 3
+        Dim y As Integer = wielkoscGryY - 3
         Dim i As Integer
 
         Dim struc As New structSnakeGracz2()
