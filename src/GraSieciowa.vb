@@ -568,7 +568,7 @@ Public Class GraSieciowa
     End Sub
 
     Private Sub GraSieciowa_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-
+        wyslijwiadomosc("@!!!!#")
 
     End Sub
 
@@ -858,13 +858,13 @@ idz:
         ComboBox1.Enabled = False
         ' Disabling the combo box and selecting the form sends later key presses to the form's
         ' KeyDown.
-        Me.Select()
+        Me.Focus()
 
         initialize()
     End Sub
     ''' <summary>
-    ''' Player two starts three cells in from the far corner, e.g. 17,17 on a 20 x 20 board. Like
-    ''' player one, all its segments share that cell.
+    ''' Player two starts three cells in from the far corner, e.g. 17,17 on a 20 x 20 board and row
+    ''' 37, column 57 on 40 x 60. Like player one, all its segments share that cell.
     ''' </summary>
     Private Sub initSnakeGracz2()
 
@@ -873,8 +873,8 @@ idz:
 
         Dim p As Point
 
-        Dim viStartY As Integer = wielkoscGryY - 3
-        Dim viStartX As Integer = wielkoscGryX - 3
+        Dim viStartY As Integer = wielkoscGryX - 3
+        Dim viStartX As Integer = wielkoscGryY - 3
 
         p = New Point(viStartY, viStartX)
 
