@@ -1,28 +1,69 @@
 Imports System.Reflection
 Imports System.Threading
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
-''' Runs each test on its own UI thread (so My.Forms gives it fresh default instances), reaches
-''' private members by reflection, and answers the message boxes the forms show.
+''' Runs the tests on one UI thread, reaches private members by reflection, and answers the message
+''' boxes the forms show.
 ''' </summary>
 Public Module Pomocnik
+    Private kolejka As New System.Collections.Concurrent.BlockingCollection(Of Action)
+    Private watekUI As Thread
+    Private zegary As New List(Of System.Windows.Forms.Timer)
+
+    ''' <summary>
+    ''' Runs a test on the one UI thread that all tests share (Mono's X11 driver takes a single one),
+    ''' then closes every form it left open.
+    ''' </summary>
     Public Sub NaWatkuUI(ByVal test As Action)
+        If watekUI Is Nothing Then
+            watekUI = New Thread(Sub()
+                                     For Each zadanie In kolejka.GetConsumingEnumerable()
+                                         zadanie()
+                                     Next
+                                 End Sub)
+            watekUI.IsBackground = True
+            watekUI.SetApartmentState(ApartmentState.STA)
+            watekUI.Start()
+        End If
         Dim blad As Exception = Nothing
-        Dim watek As New Thread(Sub()
-                                    Try
-                                        test()
-                                    Catch ex As Exception
-                                        blad = ex
-                                    Finally
-                                        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                            f.Dispose()
-                                        Next
-                                    End Try
-                                End Sub)
-        watek.SetApartmentState(ApartmentState.STA)
-        watek.Start()
-        watek.Join()
-        If blad IsNot Nothing Then Throw New Exception(blad.Message, blad)
+        Dim gotowe As New ManualResetEventSlim()
+        kolejka.Add(Sub()
+                        Try
+                            test()
+                        Catch ex As Exception
+                            blad = ex
+                        Finally
+                            Zamknij()
+                            gotowe.Set()
+                        End Try
+                    End Sub)
+        gotowe.Wait()
+        If blad IsNot Nothing Then Throw New Exception(blad.ToString(), blad)
+    End Sub
+
+    ''' <summary>
+    ''' Closes the open forms as a player would, so that their closing code runs (a closing form may
+    ''' show another), then disposes what is left.
+    ''' </summary>
+    Private Sub Zamknij()
+        For Each zegar In zegary
+            zegar.Dispose()
+        Next
+        zegary.Clear()
+        For runda As Integer = 1 To 4
+            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                Try
+                    f.Close()
+                Catch ex As Exception
+                End Try
+            Next
+            Application.DoEvents()
+        Next
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
     End Sub
 
     Public Function Pole(ByVal obiekt As Object, ByVal nazwa As String) As Object
@@ -37,9 +78,9 @@ Public Module Pomocnik
         Return obiekt.GetType().GetMethod(nazwa, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(obiekt, argumenty)
     End Function
 
-    ''' <summary>A key pressed while the form has the focus.</summary>
-    Public Sub Klawisz(ByVal forma As Control, ByVal klawisz As Keys)
-        Wywolaj(forma, "OnKeyDown", New KeyEventArgs(klawisz))
+    ''' <summary>A key pressed while the control has the focus.</summary>
+    Public Sub Klawisz(ByVal kontrolka As Control, ByVal klawisz As Keys)
+        Wywolaj(kontrolka, "OnKeyDown", New KeyEventArgs(klawisz))
     End Sub
 
     ''' <summary>Pumps messages until the condition holds or the time runs out.</summary>
@@ -53,7 +94,7 @@ Public Module Pomocnik
     End Function
 
     ''' <summary>
-    ''' Answers every message box that opens on this thread with the button of that text and keeps
+    ''' Answers every message box that opens on this thread with the button of that text, and keeps
     ''' their messages.
     ''' </summary>
     Public Function Odpowiadaj(ByVal przycisk As String) As List(Of String)
@@ -68,6 +109,7 @@ Public Module Pomocnik
                                    Next
                                End Sub
         zegar.Start()
+        zegary.Add(zegar)
         Return wiadomosci
     End Function
 End Module
