@@ -15,17 +15,6 @@ Public Class DwochGraczyTesty
         Return gra
     End Function
 
-    Private Sub Ruch(ByVal gra As dwGr, ByVal ile As Integer)
-        For i As Integer = 1 To ile
-            Wywolaj(gra, "moveSnake")
-        Next
-    End Sub
-
-    Private Function Glowa(ByVal gra As dwGr, ByVal waz As String) As Point
-        Dim segment As Object = CType(Pole(gra, waz), Collection)(1)
-        Return New Point(segment.x, segment.y)
-    End Function
-
     <Fact>
     Public Sub NaXLObaWezeJezdzaNaSwoichKlawiszach()
         NaWatkuUI(Sub()

@@ -15,17 +15,6 @@ Public Class JedenGraczTesty
         Return gra
     End Function
 
-    Private Sub Ruch(ByVal gra As Form1, ByVal ile As Integer)
-        For i As Integer = 1 To ile
-            Wywolaj(gra, "moveSnake")
-        Next
-    End Sub
-
-    Private Function Glowa(ByVal gra As Form1) As Point
-        Dim segment As Object = CType(Pole(gra, "snake"), Collection)(1)
-        Return New Point(segment.x, segment.y)
-    End Function
-
     <Fact>
     Public Sub WazNieZawracaASpacjaPauzuje()
         NaWatkuUI(Sub()

@@ -78,6 +78,19 @@ Public Module Pomocnik
         Return obiekt.GetType().GetMethod(nazwa, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(obiekt, argumenty)
     End Function
 
+    ''' <summary>Moves the snakes of a game by a number of ticks, without its timer.</summary>
+    Public Sub Ruch(ByVal gra As Form, ByVal ile As Integer)
+        For i As Integer = 1 To ile
+            Wywolaj(gra, "moveSnake")
+        Next
+    End Sub
+
+    ''' <summary>The row and column of a snake's head.</summary>
+    Public Function Glowa(ByVal gra As Form, Optional ByVal waz As String = "snake") As Point
+        Dim segment As Object = CType(Pole(gra, waz), Collection)(1)
+        Return New Point(segment.x, segment.y)
+    End Function
+
     ''' <summary>A key pressed while the control has the focus.</summary>
     Public Sub Klawisz(ByVal kontrolka As Control, ByVal klawisz As Keys)
         Wywolaj(kontrolka, "OnKeyDown", New KeyEventArgs(klawisz))

@@ -90,11 +90,6 @@ Public Class SiecTesty
         Return okno
     End Function
 
-    Private Function Glowa(ByVal gra As GraSieciowa, ByVal waz As String) As Point
-        Dim segment As Object = CType(Pole(gra, waz), Collection)(1)
-        Return New Point(segment.x, segment.y)
-    End Function
-
     <Fact>
     Public Sub LobbySpotykaGraczyIOtwieraGre()
         NaWatkuUI(Sub()
