@@ -856,7 +856,7 @@ idz:
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Panel1.Visible = False
         ComboBox1.Enabled = False
-        ' Disabling the combo box and selecting the form sends later key presses to the form's
+        ' Disabling the combo box and focusing the form sends later key presses to the form's
         ' KeyDown.
         Me.Focus()
 
