@@ -107,17 +107,17 @@ Public Module Pomocnik
     End Function
 
     ''' <summary>
-    ''' Answers every message box that opens on this thread with the button of that text, and keeps
-    ''' their messages.
+    ''' Answers every message box that opens on this thread with the first of these buttons that it
+    ''' has, and keeps their messages.
     ''' </summary>
-    Public Function Odpowiadaj(ByVal przycisk As String) As List(Of String)
+    Public Function Odpowiadaj(ParamArray przyciski() As String) As List(Of String)
         Dim wiadomosci As New List(Of String)
         Dim zegar As New System.Windows.Forms.Timer With {.Interval = 20}
         AddHandler zegar.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                        If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
                                            wiadomosci.Add(Pole(f, "msgbox_text"))
-                                           f.Controls.OfType(Of Button)().First(Function(b) b.Text = przycisk).PerformClick()
+                                           f.Controls.OfType(Of Button)().First(Function(b) przyciski.Contains(b.Text)).PerformClick()
                                        End If
                                    Next
                                End Sub

@@ -7,7 +7,7 @@ Public Class PoziomyTesty
     <Fact>
     Public Sub PoziomZKreatoraJestWGrzeIWracaDoKreatora()
         NaWatkuUI(Sub()
-                      Dim wiadomosci As List(Of String) = Odpowiadaj("OK")
+                      Dim wiadomosci As List(Of String) = Odpowiadaj("OK", "No")
                       Try
                           Dim kreator As kreatorPoziomow = MyProject.Forms.kreatorPoziomow
                           kreator.Show()
@@ -18,7 +18,10 @@ Public Class PoziomyTesty
                           Wywolaj(kreator.DoubleBufferPanel1, "OnMouseClick", New MouseEventArgs(MouseButtons.Right, 1, 2 * 20 + 5, 6 * 20 + 5, 0))
                           kreator.TextBox1.Text = "test S"
                           kreator.Button1.PerformClick()
-                          Assert.Equal({"Zapis udany!"}, wiadomosci)
+                          ' Saved again under that name, it asks first; No keeps the file.
+                          Wywolaj(kreator.DoubleBufferPanel1, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 8 * 20 + 5, 8 * 20 + 5, 0))
+                          kreator.Button1.PerformClick()
+                          Assert.Equal({"Zapis udany!", "Plik o podanej nazwie już istnieje, czy chcesz go zastąpić??"}, wiadomosci)
                           kreator.Close()
                           Assert.True(MyProject.Forms.menuForma.Visible)
 
