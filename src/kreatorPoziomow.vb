@@ -578,6 +578,8 @@ Public Class kreatorPoziomow
                 COLUMN_COUNT = 60
                 ROW_COUNT = 40
         End Select
+        ' The size picker follows the loaded level, so that saving it again writes its own size.
+        If rodzaj >= 0 And rodzaj <= 4 Then ComboBox1.SelectedIndex = rodzaj
         ' The grid is cleared before loading, so only the file's cells end up set.
         ReDim przeszkoda2(ROW_COUNT, COLUMN_COUNT)
         For col As Integer = 0 To COLUMN_COUNT - 1

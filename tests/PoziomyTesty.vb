@@ -42,6 +42,7 @@ Public Class PoziomyTesty
                           kreator.ComboBox2.SelectedItem = "test S"
                           kreator.Button2.PerformClick()
                           Assert.Equal(New Size(600, 600), kreator.DoubleBufferPanel1.Size)
+                          Assert.Equal("S", kreator.ComboBox1.Text)
                           Dim zajete As Boolean(,) = Pole(kreator, "zajetepola")
                           Assert.Equal(1, zajete.Cast(Of Boolean)().Count(Function(p) p))
                           Assert.True(zajete(5, 7))
