@@ -12,6 +12,8 @@ Public Class DwochGraczyTesty
         gra.ComboBox1.SelectedItem = "Czysta plansza"
         gra.Button1.PerformClick()
         gra.Timer1.Stop()
+        ' The token stands in the corner, which no snake here passes, so no score rests on chance.
+        Ustaw(gra, "token", CType(Pole(gra, "pola"), Rectangle(,))(0, 0))
         Return gra
     End Function
 
