@@ -213,12 +213,18 @@ Public Class Form1
         'move snake forward, if it have moved backward then restore backBrush over lasprevious rectangle
         Dim backbmp As New Bitmap(SIZEPLANSZY.Width, SIZEPLANSZY.Height)
         Dim g As Graphics = Graphics.FromImage(backbmp)
+        Dim poprzedniaKlatka As Image = BackgroundImage
         snakeStruct = snake.Item(snake.Count) 'last item
         g.FillRectangle(backBrush, snakeStruct.rect)
 
         'remove last rectangle
         snake.Remove(snake.Count)
         zajetepola(snakeStruct.x, snakeStruct.y) = False
+        ' The cell stays taken while another segment stands on it, such as the head copy that a
+        ' token adds or the start cell that all segments share.
+        For Each segment As structSnake In snake
+            If segment.x = snakeStruct.x And segment.y = snakeStruct.y Then zajetepola(segment.x, segment.y) = True
+        Next
 
         'add new rectangle as first element, unless it has moved onto a filled field
         snakeStruct = snake.Item(1)
@@ -242,6 +248,7 @@ Public Class Form1
                         initialize()
                         Exit Sub
                     Else
+                        StartGry = False
                         Exit Sub
                     End If
                 End If
@@ -255,6 +262,7 @@ Public Class Form1
                         initialize()
                         Exit Sub
                     Else
+                        StartGry = False
                         Exit Sub
                     End If
                 End If
@@ -268,6 +276,7 @@ Public Class Form1
                         initialize()
                         Exit Sub
                     Else
+                        StartGry = False
                         Exit Sub
                     End If
                 End If
@@ -281,6 +290,7 @@ Public Class Form1
                         initialize()
                         Exit Sub
                     Else
+                        StartGry = False
                         Exit Sub
                     End If
                 End If
@@ -289,9 +299,9 @@ Public Class Form1
         End Select
 
 
-        ' In the initial paused state every segment sits on (3,3). Removing the tail clears that
-        ' cell, so this check passes and the head copy is put back in place.
-        If zajetepola(x1, y1) = True Then
+        ' In the initial paused state every segment sits on (3,3) and the head does not move, so
+        ' its own cell is not a collision and the head copy is put back in place.
+        If zajetepola(x1, y1) = True And PAUZA = False Then
             Timer1.Enabled = False
 
             Dim msg As New DialogResult
@@ -299,7 +309,7 @@ Public Class Form1
             If msg = Windows.Forms.DialogResult.Yes Then
                 initialize()
             Else
-
+                StartGry = False
             End If
         ElseIf przeszkody(x1, y1) = True Then
             Timer1.Enabled = False
@@ -308,7 +318,7 @@ Public Class Form1
             If msg = Windows.Forms.DialogResult.Yes Then
                 initialize()
             Else
-
+                StartGry = False
             End If
         Else
 
@@ -366,7 +376,9 @@ Public Class Form1
             Next
 
             g.FillRectangle(New SolidBrush(snakeStruct.KolorWeza), snakeStruct.rect)
+            g.Dispose()
             Me.BackgroundImage = backbmp
+            poprzedniaKlatka.Dispose()
             ' This works out as 200 - Interval. For example, 150 ms shows 50 and 80 ms shows 120.
             snakeSpeed = 100 + (((100 - Timer1.Interval) / 100) * 100)
             Me.Text = "Zebrane punkty: " + punkty.ToString + " ,szybkość gry: " + snakeSpeed.ToString

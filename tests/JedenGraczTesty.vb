@@ -30,6 +30,12 @@ Public Class JedenGraczTesty
                       Assert.False(gra.Timer1.Enabled)
                       Klawisz(gra, Keys.Space)
                       Assert.True(gra.Timer1.Enabled)
+                      ' A round lost and answered No stays over: Space does not resume it.
+                      Klawisz(gra, Keys.Up)
+                      Ruch(gra, 4)
+                      Klawisz(gra, Keys.Space)
+                      Assert.False(gra.Timer1.Enabled)
+                      Assert.Equal({"Uderzyłeś w krawędź planszy, czy chcesz zacząć grę od nowa?"}, wiadomosci)
                   End Sub)
     End Sub
 
@@ -61,6 +67,23 @@ Public Class JedenGraczTesty
                       Assert.Equal("Zjadłeś własny ogon, czy chcesz zacząć grę od nowa?", wiadomosci.Last())
                       gra.Close()
 
+                      ' The snake eats at columns 4 and 5, then turns back into the cell of the first token.
+                      gra = Graj("Czysta plansza")
+                      pola = Pole(gra, "pola")
+                      Klawisz(gra, Keys.Right)
+                      For Each kolumna In {4, 5}
+                          Ustaw(gra, "token", pola(3, kolumna))
+                          Ruch(gra, 1)
+                      Next
+                      Ustaw(gra, "token", pola(0, 0))
+                      For Each kierunek In {Keys.Down, Keys.Left, Keys.Up}
+                          Klawisz(gra, kierunek)
+                          Ruch(gra, 1)
+                      Next
+                      Assert.Equal(3, wiadomosci.Count)
+                      Assert.Equal("Zjadłeś własny ogon, czy chcesz zacząć grę od nowa?", wiadomosci.Last())
+                      gra.Close()
+
                       ' Belka, the XS level: row 10, columns 5 to 14.
                       gra = Graj("Belka")
                       Klawisz(gra, Keys.Right)
@@ -68,7 +91,7 @@ Public Class JedenGraczTesty
                       Klawisz(gra, Keys.Down)
                       Ruch(gra, 7)
                       Assert.Equal("Uderzyłeś w przeszkodę, czy chcesz zacząć grę od nowa?", wiadomosci.Last())
-                      Assert.Equal(3, wiadomosci.Count)
+                      Assert.Equal(4, wiadomosci.Count)
                   End Sub)
     End Sub
     <Fact>
