@@ -301,6 +301,11 @@ Public Class dwGr
 
         snake.Remove(snake.Count)
         zajetepola(deleteobject.x, deleteobject.y) = False
+        ' The cell stays taken while another segment stands on it, such as the head copy that a
+        ' token adds or the start cell that all segments share.
+        For Each segment As structSnake In snake
+            If segment.x = deleteobject.x And segment.y = deleteobject.y Then zajetepola(segment.x, segment.y) = True
+        Next
 
         ' Collection is 1-based: Item(1) is the head and Item(Count) the tail. structSnake is a
         ' value type, so movingObject is a copy. The moved copy is inserted as the new head, and
@@ -316,6 +321,9 @@ Public Class dwGr
 
         snakeGracz2.Remove(snakeGracz2.Count)
         zajetepola(deleteobjectGracz2.x, deleteobjectGracz2.y) = False
+        For Each segment As structSnakeGracz2 In snakeGracz2
+            If segment.x = deleteobjectGracz2.x And segment.y = deleteobjectGracz2.y Then zajetepola(segment.x, segment.y) = True
+        Next
 
         Dim movingObjectGracz2 As structSnakeGracz2 = CType(snakeGracz2.Item(1), structSnakeGracz2)
 
@@ -442,7 +450,7 @@ Public Class dwGr
 
             ' Player 2 is resolved before player 1, and its new head is marked occupied before
             ' player 1 is checked. If both heads enter the same cell, only player 1 dies.
-            If zajetepola(windowGracz2, poleGracz2) = True Then
+            If zajetepola(windowGracz2, poleGracz2) = True And PAUZAGracza2 = False Then
                 Timer1.Enabled = False
                 gracz2dead = True
             End If
@@ -460,7 +468,7 @@ Public Class dwGr
 
             Else
                 ' Pauza only holds before the first key, when every segment shares the start cell.
-                ' Removing the tail cleared that cell, so it is marked occupied again.
+                ' The head stays on it, which is no collision, and the cell stays occupied.
                 zajetepola(windowGracz2, poleGracz2) = True
             End If
 
@@ -498,7 +506,7 @@ Public Class dwGr
 
         If response1 = False Then
 
-            If zajetepola(window, pole) = True Then
+            If zajetepola(window, pole) = True And PAUZA = False Then
                 Timer1.Enabled = False
                 gracz1dead = True
             End If
@@ -515,8 +523,7 @@ Public Class dwGr
                 zajetepola(window, pole) = True
 
             Else
-                ' Same as for player 2: the paused snake's shared start cell was cleared by the
-                ' tail removal and is marked occupied again.
+                ' Same as for player 2: the paused snake's shared start cell stays occupied.
                 zajetepola(window, pole) = True
             End If
 
@@ -576,6 +583,7 @@ Public Class dwGr
         Next
 
         D.FillRectangle(New SolidBrush(movingObjectGracz2.KolorWeza), movingObjectGracz2.rect)
+        D.Dispose()
         ' This equals 200 minus the interval, e.g. 150 ms gives 50 and 80 ms gives 120.
         snakeSpeed = 100.0# + (100 - Timer1.Interval) / 100.0# * 100.0#
         Me.Text = "Gracz1 punkty: " & punkty.ToString() & " | Gracz2 punkty: " & punktyGracz2.ToString()
@@ -634,6 +642,8 @@ Public Class dwGr
             End If
         Else
 
+            ' The frame shown until now is released as the new one replaces it.
+            Me.BackgroundImage.Dispose()
             Me.BackgroundImage = PlanszaGlowna2
             Me.Refresh()
 

@@ -26,17 +26,27 @@ Public Class DwochGraczyTesty
                       Assert.Equal({40, 60}, {gra.wielkoscGryX, gra.wielkoscGryY})
                       Assert.Equal({Color.Gold, Color.Aqua}, {gra.kolorw, gra.kolorwGracz2})
                       Assert.Equal(New Point(37, 57), Glowa(gra, "snakeGracz2"))
+                      Dim pola As Rectangle(,) = Pole(gra, "pola")
                       Klawisz(gra, Keys.Right)
                       Klawisz(gra, Keys.A)
-                      Ruch(gra, 2)
+                      ' Player 1 eats a token on its first move, player 2 on its second.
+                      Ustaw(gra, "token", pola(3, 4))
+                      Ruch(gra, 1)
+                      Ustaw(gra, "token", pola(37, 55))
+                      Ruch(gra, 1)
+                      Ustaw(gra, "token", pola(0, 0))
                       Assert.Equal(New Point(3, 5), Glowa(gra, "snake"))
                       Assert.Equal(New Point(37, 55), Glowa(gra, "snakeGracz2"))
                       Klawisz(gra, Keys.Down)
                       Klawisz(gra, Keys.W)
+                      Dim klatka As Image = gra.BackgroundImage
                       Ruch(gra, 1)
                       Assert.Equal(New Point(4, 5), Glowa(gra, "snake"))
                       Assert.Equal(New Point(36, 55), Glowa(gra, "snakeGracz2"))
-                      Assert.Equal("Gracz1 punkty: 0 | Gracz2 punkty: 0", gra.Text)
+                      Assert.Equal("Gracz1 punkty: 1 | Gracz2 punkty: 1", gra.Text)
+                      Assert.True(Zajete(gra, "snake") And Zajete(gra, "snakeGracz2"))
+                      ' The frame shown before the move is released.
+                      Assert.Throws(Of ArgumentException)(Function() klatka.Width)
                   End Sub)
     End Sub
 

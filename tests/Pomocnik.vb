@@ -91,6 +91,12 @@ Public Module Pomocnik
         Return New Point(segment.x, segment.y)
     End Function
 
+    ''' <summary>Whether every cell that a snake's segments stand on is marked taken.</summary>
+    Public Function Zajete(ByVal gra As Form, ByVal waz As String) As Boolean
+        Dim zajetepola As Boolean(,) = Pole(gra, "zajetepola")
+        Return CType(Pole(gra, waz), Collection).Cast(Of Object)().All(Function(s) zajetepola(s.x, s.y))
+    End Function
+
     ''' <summary>A key pressed while the control has the focus.</summary>
     Public Sub Klawisz(ByVal kontrolka As Control, ByVal klawisz As Keys)
         Wywolaj(kontrolka, "OnKeyDown", New KeyEventArgs(klawisz))
