@@ -270,6 +270,7 @@ Public Class GraSieciowa
 
             tSentOrReceivedData = New SentOrReceivedData
             tSentOrReceivedData.ActualBytes = tReceivedBytesRefInParam
+            tSocket.Close()
         Catch ex As Exception
             If tSocket.Connected = True Then tSocket.Close()
             Exit Sub
@@ -983,6 +984,11 @@ idz:
         gfx.FillRectangle(backBrush, oSnake.rect)
         snake.Remove(snake.Count)
         zajetepola(oSnake.x, oSnake.y) = False
+        ' The cell stays taken while another segment stands on it, such as the head copy that a
+        ' token adds or the start cell that all segments share.
+        For Each segment As structSnake In snake
+            If segment.x = oSnake.x And segment.y = oSnake.y Then zajetepola(segment.x, segment.y) = True
+        Next
 
         oSnake = snake.Item(1)
         viSnakeX = oSnake.x
@@ -1000,6 +1006,9 @@ idz:
         snakeGracz2.Remove(snakeGracz2.Count)
 
         zajetepola(oSnakeGracz2.x, oSnakeGracz2.y) = False
+        For Each segment As structSnakeGracz2 In snakeGracz2
+            If segment.x = oSnakeGracz2.x And segment.y = oSnakeGracz2.y Then zajetepola(segment.x, segment.y) = True
+        Next
 
         oSnakeGracz2 = snakeGracz2.Item(1)
         viSnakeXGracz2 = oSnakeGracz2.x
@@ -1062,6 +1071,7 @@ idz:
 
         Select Case KIERUNEK2
             Case Is = 0
+                curDirectionGracz2 = DirectionGracz2.Downward
                 viSnakeXGracz2 += 1
 
 
@@ -1074,6 +1084,7 @@ idz:
                 End If
 
             Case Is = 1
+                curDirectionGracz2 = DirectionGracz2.Leftward
                 viSnakeYGracz2 -= 1
 
                 If viSnakeYGracz2 < 0 Then
@@ -1085,6 +1096,7 @@ idz:
                 End If
 
             Case Is = 2
+                curDirectionGracz2 = DirectionGracz2.Rightward
                 viSnakeYGracz2 += 1
 
                 If viSnakeYGracz2 > wielkoscGryY - 1 Then
@@ -1096,6 +1108,7 @@ idz:
                 End If
 
             Case Is = 3
+                curDirectionGracz2 = DirectionGracz2.Upward
                 viSnakeXGracz2 -= 1
                 If viSnakeXGracz2 < 0 Then
                     Timer1.Enabled = False
@@ -1113,7 +1126,7 @@ idz:
         If dead = False Then
 
 
-            If zajetepola(viSnakeX, viSnakeY) = True Then
+            If zajetepola(viSnakeX, viSnakeY) = True And PAUZA = False Then
 
                 Timer1.Enabled = False
                 gracz2dead = True
@@ -1145,8 +1158,9 @@ idz:
                 snake.Add(oSnake, , , snake.Count)
                 snakeLength = snake.Count
 
-                Timer1.Interval -= 2
-                If Timer1.Interval < 0 Then
+                If Timer1.Interval > 2 Then
+                    Timer1.Interval -= 2
+                Else
                     Timer1.Interval = 1
                 End If
                 tokenGracz1 = False
@@ -1159,7 +1173,7 @@ idz:
         If deadGracz2 = False Then
 
 
-            If zajetepola(viSnakeXGracz2, viSnakeYGracz2) = True Then
+            If zajetepola(viSnakeXGracz2, viSnakeYGracz2) = True And PAUZAGracza2 = False Then
 
                 Timer1.Enabled = False
                 gracz1dead = True
@@ -1192,8 +1206,9 @@ idz:
                 snakeGracz2.Add(oSnakeGracz2, , , snakeGracz2.Count)
                 snakeLengthGracz2 = snakeGracz2.Count
 
-                Timer1.Interval -= 2
-                If Timer1.Interval < 0 Then
+                If Timer1.Interval > 2 Then
+                    Timer1.Interval -= 2
+                Else
                     Timer1.Interval = 1
                 End If
                 tokenGracz2 = False
@@ -1242,12 +1257,14 @@ idz:
 
         Next
         gfx.FillRectangle(New SolidBrush(oSnakeGracz2.KolorWeza), oSnakeGracz2.rect)
+        gfx.Dispose()
 
         ' tekst wyswietlania nad
         snakeSpeed = 100 + ((100 - Me.Timer1.Interval) / 100) * 100
         Me.Text = "Gracz1 punkty: " & punkty.ToString & " | Gracz2 punkty: " & punktyGracz2.ToString
 
 
+        Me.BackgroundImage.Dispose()
         Me.BackgroundImage = bm
         Me.Refresh()
 
@@ -1280,6 +1297,11 @@ idz:
         gfx.FillRectangle(backBrush, oSnake.rect)
         snake.Remove(snake.Count)
         zajetepola(oSnake.x, oSnake.y) = False
+        ' The cell stays taken while another segment stands on it, such as the head copy that a
+        ' token adds or the start cell that all segments share.
+        For Each segment As structSnake In snake
+            If segment.x = oSnake.x And segment.y = oSnake.y Then zajetepola(segment.x, segment.y) = True
+        Next
 
         oSnake = snake.Item(1)
         viSnakeX = oSnake.x
@@ -1297,6 +1319,9 @@ idz:
         snakeGracz2.Remove(snakeGracz2.Count)
 
         zajetepola(oSnakeGracz2.x, oSnakeGracz2.y) = False
+        For Each segment As structSnakeGracz2 In snakeGracz2
+            If segment.x = oSnakeGracz2.x And segment.y = oSnakeGracz2.y Then zajetepola(segment.x, segment.y) = True
+        Next
 
         oSnakeGracz2 = snakeGracz2.Item(1)
         viSnakeXGracz2 = oSnakeGracz2.x
@@ -1357,9 +1382,8 @@ idz:
                     dead = True
 
                 End If
-            ' While paused, the head stays put and re-enters its own cell. This passes the
-            ' occupancy check only because the tail removal above has just freed that cell, which
-            ' holds while all segments share one cell, as they do at start.
+            ' While paused, the head stays put on its own cell, which all segments share at start.
+            ' Staying there is no collision, so the occupancy check below skips a paused head.
             Case Direction.Pauza
                 UZYTEKIERUNKIGRAC1 = 4
                 PAUZA = True
@@ -1427,7 +1451,7 @@ idz:
 
             ' Player one's new head is marked before player two is checked, so when both heads
             ' enter the same cell only player two dies.
-            If zajetepola(viSnakeX, viSnakeY) = True Then
+            If zajetepola(viSnakeX, viSnakeY) = True And PAUZA = False Then
 
                 Timer1.Enabled = False
                 gracz1dead = True
@@ -1466,8 +1490,9 @@ idz:
 
                 ' Each token shortens the tick by 2 ms for both snakes, e.g. from 150 to 148 on a
                 ' 20 x 20 board.
-                Timer1.Interval -= 2
-                If Timer1.Interval < 0 Then
+                If Timer1.Interval > 2 Then
+                    Timer1.Interval -= 2
+                Else
                     Timer1.Interval = 1
                 End If
                 ' tokenGracz1 tells the client, in the next "ruch", that player one ate. setToken
@@ -1482,7 +1507,7 @@ idz:
         If deadGracz2 = False Then
 
 
-            If zajetepola(viSnakeXGracz2, viSnakeYGracz2) = True Then
+            If zajetepola(viSnakeXGracz2, viSnakeYGracz2) = True And PAUZAGracza2 = False Then
 
                 Timer1.Enabled = False
                 gracz2dead = True
@@ -1517,8 +1542,9 @@ idz:
                 snakeGracz2.Add(oSnakeGracz2, , , snakeGracz2.Count)
                 snakeLengthGracz2 = snakeGracz2.Count
 
-                Timer1.Interval -= 2
-                If Timer1.Interval < 0 Then
+                If Timer1.Interval > 2 Then
+                    Timer1.Interval -= 2
+                Else
                     Timer1.Interval = 1
                 End If
                 tokenGracz2 = True
@@ -1565,6 +1591,7 @@ idz:
 
         Next
         gfx.FillRectangle(New SolidBrush(oSnakeGracz2.KolorWeza), oSnakeGracz2.rect)
+        gfx.Dispose()
 
         ' tekst wyswietlania nad
         snakeSpeed = 100 + ((100 - Me.Timer1.Interval) / 100) * 100
@@ -1614,6 +1641,8 @@ idz:
 
             End If
         Else
+            ' The frame shown until now is released as the new one replaces it.
+            Me.BackgroundImage.Dispose()
             Me.BackgroundImage = bm
             Me.Refresh()
 
@@ -1690,7 +1719,8 @@ idz:
                         If curDirectionGracz2 = DirectionGracz2.Downward Or curDirectionGracz2 = DirectionGracz2.Upward Then
                         Else
                             ' The client only asks. The host sets curDirectionGracz2 when this
-                            ' arrives and uses it on its next tick.
+                            ' arrives and uses it on its next tick. Here curDirectionGracz2 is the
+                            ' direction of player two's last move, from moveSnake2.
                             wyslijwiadomosc("2d")
                         End If
 

@@ -157,13 +157,19 @@ Public Class SiecTesty
 
                           strona.Wyslij("Gracz2Gotowy")
                           Assert.True(strona.Dostala(Function(w) w.StartsWith("ruch#4#4#")))
-                          Klawisz(gra, Keys.Up)
                           strona.Wyslij("2l")
+                          Assert.True(strona.Dostala(Function(w) w.StartsWith("ruch#4#1#")))
+                          ' Player 1 eats the token above it on a 2 ms tick, which then stays at 1 ms.
+                          Ustaw(gra, "token", CType(Pole(gra, "pola"), Rectangle(,))(2, 3))
+                          gra.Timer1.Interval = 2
+                          Klawisz(gra, Keys.Up)
                           Assert.True(strona.Dostala(Function(w) w = "1u"))
-                          Assert.True(strona.Dostala(Function(w) w.StartsWith("ruch#3#1#")))
+                          Assert.True(strona.Dostala(Function(w) w.StartsWith("ruch#3#1#True#")))
                           ' Player 1 goes up into the wall from row 3.
                           Assert.True(Czekaj(Function() wiadomosci.Count > 0))
                           Assert.Equal({"Wygrał Gracz 2."}, wiadomosci)
+                          Assert.Equal(1, gra.Timer1.Interval)
+                          Assert.True(Zajete(gra, "snake"))
                           Assert.True(strona.Dostala(Function(w) w = "wygG2"))
                           gra.Close()
                           Assert.True(strona.Dostala(Function(w) w = "@!!!!#"))
@@ -195,8 +201,13 @@ Public Class SiecTesty
                           Assert.True(strona.Dostala(Function(w) w = "#juz"))
                           Assert.Equal(New Point(3, 4), Glowa(gra, "snake"))
                           Assert.Equal(New Point(17, 16), Glowa(gra, "snakeGracz2"))
+                          ' Player 2 goes left, so Right, which would turn it back into itself, is not sent.
+                          Klawisz(gra, Keys.Right)
                           Klawisz(gra, Keys.Up)
                           Assert.True(strona.Dostala(Function(w) w = "2u"))
+                          SyncLock strona.Wiadomosci
+                              Assert.DoesNotContain("2r", strona.Wiadomosci)
+                          End SyncLock
 
                           strona.Wyslij("wygG1")
                           Assert.True(Czekaj(Function() wiadomosci.Count = 1))
