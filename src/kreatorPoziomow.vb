@@ -105,8 +105,8 @@ Public Class kreatorPoziomow
     End Sub
     ''' <summary>
     ''' Rebuilds the cell rectangles and state arrays for the current size. It seeds obstacles from
-    ''' przeszkoda2, draws the base board, and keeps planszaczysta as a blank bitmap for the mouse
-    ''' handlers to redraw on.
+    ''' przeszkoda2, draws the base board with them, and keeps planszaczysta as a blank bitmap for
+    ''' the mouse handlers to redraw on.
     ''' </summary>
     Private Sub initRectangles()
         Dim wymiarpola As Integer = 19
@@ -143,10 +143,10 @@ Public Class kreatorPoziomow
 
                         grafikaplanszy.FillRectangle(kolorstartowy, pola(rw, col))
                     Else
-                        grafikaplanszy.FillRectangle(kolorPola, pola(rw, col))
+                        grafikaplanszy.FillRectangle(If(zajetepola(rw, col), Brushes.White, kolorPola), pola(rw, col))
                     End If
                 Else
-                    grafikaplanszy.FillRectangle(kolorPola, pola(rw, col))
+                    grafikaplanszy.FillRectangle(If(zajetepola(rw, col), Brushes.White, kolorPola), pola(rw, col))
                 End If
             Next
         Next
@@ -235,6 +235,7 @@ Public Class kreatorPoziomow
             End If
 
 
+            DoubleBufferPanel1.BackgroundImage.Dispose()
             DoubleBufferPanel1.BackgroundImage = planszaRysunkowa
 
             grafikaplanszy.Dispose()
@@ -293,6 +294,7 @@ Public Class kreatorPoziomow
                 End If
             End If
 
+            DoubleBufferPanel1.BackgroundImage.Dispose()
             DoubleBufferPanel1.BackgroundImage = planszaRysunkowa
 
             grafikaplanszy.Dispose()
@@ -308,6 +310,8 @@ Public Class kreatorPoziomow
                         Dim brusz As Graphics = Graphics.FromImage(cursorKwadracik)
                         brusz.FillRectangle(New SolidBrush(Color.White), 0, 0, cursorKwadracik.Width, cursorKwadracik.Height)
                         grafikaplanszy.DrawImage(cursorKwadracik, pola(rw, col))
+                        brusz.Dispose()
+                        cursorKwadracik.Dispose()
                     End If
 
                 Next
@@ -338,6 +342,7 @@ Public Class kreatorPoziomow
                 End If
             End If
 
+            DoubleBufferPanel1.BackgroundImage.Dispose()
             DoubleBufferPanel1.BackgroundImage = planszaRysunkowa
 
             grafikaplanszy.Dispose()
@@ -396,6 +401,7 @@ Public Class kreatorPoziomow
             End If
 
 
+            DoubleBufferPanel1.BackgroundImage.Dispose()
             DoubleBufferPanel1.BackgroundImage = planszaRysunkowa
 
             grafikaplanszy.Dispose()
@@ -450,6 +456,7 @@ Public Class kreatorPoziomow
                 End If
             End If
 
+            DoubleBufferPanel1.BackgroundImage.Dispose()
             DoubleBufferPanel1.BackgroundImage = planszaRysunkowa
 
             grafikaplanszy.Dispose()

@@ -13,7 +13,10 @@ Public Class PoziomyTesty
                           kreator.Show()
                           kreator.ComboBox1.SelectedIndex = 1
                           ' A click on row 5, column 7; a right click on row 6, column 2 erases it again.
+                          Dim obraz As Image = kreator.DoubleBufferPanel1.BackgroundImage
                           Wywolaj(kreator.DoubleBufferPanel1, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 7 * 20 + 5, 5 * 20 + 5, 0))
+                          ' The image that the click replaced is released.
+                          Assert.Throws(Of ArgumentException)(Function() obraz.Width)
                           Wywolaj(kreator.DoubleBufferPanel1, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 2 * 20 + 5, 6 * 20 + 5, 0))
                           Wywolaj(kreator.DoubleBufferPanel1, "OnMouseClick", New MouseEventArgs(MouseButtons.Right, 1, 2 * 20 + 5, 6 * 20 + 5, 0))
                           kreator.TextBox1.Text = "test S"
