@@ -1,10 +1,10 @@
 Public Class Form1
 
     Private Enum Direction
-        Rightward 'right direction of movement (right and -)
-        Downward 'down direction of movement (down and +)
-        Leftward 'left direction of movement (left and +)
-        Upward 'up direction of movement (up and -)
+        Rightward 'right direction of movement (column +1)
+        Downward 'down direction of movement (row +1)
+        Leftward 'left direction of movement (column -1)
+        Upward 'up direction of movement (row -1)
         Pauza
     End Enum
 
@@ -116,8 +116,6 @@ Public Class Form1
         ReDim pola(wielkoscGryX, wielkoscGryY)
         ReDim zajetepola(wielkoscGryX, wielkoscGryY)
         ReDim przeszkody(wielkoscGryX, wielkoscGryY)
-        Dim i As Integer = 0
-        Dim ii As Integer = 0
 
         For n As Integer = 0 To wielkoscGryY - 1
             For j As Integer = 0 To wielkoscGryX - 1
@@ -178,7 +176,6 @@ Public Class Form1
         Dim xs, ys As Integer
         xs = 3
         ys = 3
-        Dim ptStart As Point = New Point(xs, ys)
         'add to snake collection the INITIAL_SNAKE_RECT_COUNT rectangles
         Dim snakeStruct As structSnake
         For i As Integer = 1 To INITIAL_SNAKE_RECT_COUNT
