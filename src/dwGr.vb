@@ -62,7 +62,7 @@ Public Class dwGr
         Dim KolorWeza As Color
     End Structure
 
-    Dim class1 As New Class1()
+    Dim scenariusze As New Class1()
     Private startgry As Boolean = False
     Private gracz1smierc As Boolean = False
     Private curDirection As Direction = Direction.Pauza
@@ -78,7 +78,7 @@ Public Class dwGr
     Private jestemWruch2 As Boolean = False
 
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub dwGr_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ComboBox1.SelectedIndex = 0
         ' With graZprzszkodami set, the preview panel is skipped and the game starts at once.
@@ -88,19 +88,19 @@ Public Class dwGr
             initialize()
         Else
             Panel1.Location = New Point((Me.Width - Panel1.Width) / 2, (Me.Height - Panel1.Height) / 2)
-            class1.LadujScenariusze()
+            scenariusze.LadujScenariusze()
             ' Layouts are listed by cell count; a product not listed here adds none.
             Select Case wielkoscGryX * wielkoscGryY
                 Case 400
-                    class1.dodajScenariuszeDoComboBoxa(ComboBox1, 0)
+                    scenariusze.dodajScenariuszeDoComboBoxa(ComboBox1, 0)
                 Case 900
-                    class1.dodajScenariuszeDoComboBoxa(ComboBox1, 1)
+                    scenariusze.dodajScenariuszeDoComboBoxa(ComboBox1, 1)
                 Case 1225
-                    class1.dodajScenariuszeDoComboBoxa(ComboBox1, 2)
+                    scenariusze.dodajScenariuszeDoComboBoxa(ComboBox1, 2)
                 Case 1600
-                    class1.dodajScenariuszeDoComboBoxa(ComboBox1, 3)
+                    scenariusze.dodajScenariuszeDoComboBoxa(ComboBox1, 3)
                 Case 2400
-                    class1.dodajScenariuszeDoComboBoxa(ComboBox1, 4)
+                    scenariusze.dodajScenariuszeDoComboBoxa(ComboBox1, 4)
             End Select
 
             Panel1.Visible = True
@@ -133,8 +133,8 @@ Public Class dwGr
         Dim D As Graphics = Graphics.FromImage(PlanszaGlowna)
 
 
-        Dim szerokosc As Integer = CInt(SIZEPLANSZY.Width / wielkoscGryY - 1)
-        Dim wysokosc As Integer = CInt(SIZEPLANSZY.Height / wielkoscGryX - 1)
+        Dim szerokosc As Integer = SIZEPLANSZY.Width / wielkoscGryY - 1
+        Dim wysokosc As Integer = SIZEPLANSZY.Height / wielkoscGryX - 1
 
         ' ReDim takes upper bounds, so each array has one more row and column than the loops use.
         ReDim pola(wielkoscGryX, wielkoscGryY)
@@ -167,20 +167,20 @@ Public Class dwGr
             If ComboBox1.SelectedIndex = 0 Then
                 Select Case wielkoscGryX * wielkoscGryY
                     Case 400
-                        class1.scenarisze(przeszkody, 0)
+                        scenariusze.scenarisze(przeszkody, 0)
                     Case 900
-                        class1.scenarisze(przeszkody, 1)
+                        scenariusze.scenarisze(przeszkody, 1)
                     Case 1225
-                        class1.scenarisze(przeszkody, 2)
+                        scenariusze.scenarisze(przeszkody, 2)
                     Case 1600
-                        class1.scenarisze(przeszkody, 3)
+                        scenariusze.scenarisze(przeszkody, 3)
                     Case 2400
-                        class1.scenarisze(przeszkody, 4)
+                        scenariusze.scenarisze(przeszkody, 4)
                 End Select
             ElseIf ComboBox1.SelectedIndex = 1 Then
 
             Else
-                class1.scenariszeZwyboru(przeszkody, ComboBox1.SelectedItem.ToString)
+                scenariusze.scenariszeZwyboru(przeszkody, ComboBox1.SelectedItem.ToString)
             End If
         End If
 
@@ -222,8 +222,6 @@ Public Class dwGr
         Dim i As Integer
 
         Dim struc As New structSnakeGracz2()
-        Dim point As Point
-        point = New Point(x, y)
 
         For i = 1 To INITIAL_SNAKE_RECT_COUNT
 
@@ -254,8 +252,6 @@ Public Class dwGr
         Dim i As Integer
 
         Dim struc As New structSnake()
-        Dim point As Point
-        point = New Point(x, y)
 
         For i = 1 To INITIAL_SNAKE_RECT_COUNT
 
@@ -296,7 +292,7 @@ Public Class dwGr
 
         ' Both tails are removed and their cells freed before either head is checked, so a head
         ' may move into a cell that a tail left on this same tick.
-        Dim deleteobject As structSnake = CType(snake.Item(snake.Count), structSnake)
+        Dim deleteobject As structSnake = snake.Item(snake.Count)
         D.FillRectangle(backBrush, deleteobject.rect)
 
         snake.Remove(snake.Count)
@@ -310,13 +306,13 @@ Public Class dwGr
         ' Collection is 1-based: Item(1) is the head and Item(Count) the tail. structSnake is a
         ' value type, so movingObject is a copy. The moved copy is inserted as the new head, and
         ' the old head stays as the second segment.
-        Dim movingObject As structSnake = CType(snake.Item(1), structSnake)
+        Dim movingObject As structSnake = snake.Item(1)
 
-        Dim window As Integer = movingObject.x
-        Dim pole As Integer = movingObject.y
+        Dim wiersz As Integer = movingObject.x
+        Dim kolumna As Integer = movingObject.y
         Dim movingRect As Rectangle = New Rectangle()
 
-        Dim deleteobjectGracz2 As structSnakeGracz2 = CType(snakeGracz2.Item(snakeGracz2.Count), structSnakeGracz2)
+        Dim deleteobjectGracz2 As structSnakeGracz2 = snakeGracz2.Item(snakeGracz2.Count)
         D.FillRectangle(backBrush, deleteobjectGracz2.rect)
 
         snakeGracz2.Remove(snakeGracz2.Count)
@@ -325,16 +321,16 @@ Public Class dwGr
             If segment.x = deleteobjectGracz2.x And segment.y = deleteobjectGracz2.y Then zajetepola(segment.x, segment.y) = True
         Next
 
-        Dim movingObjectGracz2 As structSnakeGracz2 = CType(snakeGracz2.Item(1), structSnakeGracz2)
+        Dim movingObjectGracz2 As structSnakeGracz2 = snakeGracz2.Item(1)
 
-        Dim windowGracz2 As Integer = movingObjectGracz2.x
-        Dim poleGracz2 As Integer = movingObjectGracz2.y
+        Dim wierszGracz2 As Integer = movingObjectGracz2.x
+        Dim kolumnaGracz2 As Integer = movingObjectGracz2.y
         Dim movingRectGracz2 As Rectangle = New Rectangle()
 
-        ' A True response flag marks a head that left the board, so the grid lookups below are
-        ' skipped for it.
-        Dim response1 As Boolean = False
-        Dim response2 As Boolean = False
+        ' pozaPlansza1 and pozaPlansza2 mark a head that left the board, so the grid lookups below
+        ' are skipped for it.
+        Dim pozaPlansza1 As Boolean = False
+        Dim pozaPlansza2 As Boolean = False
         PAUZA = False
 
         ' **** 
@@ -344,44 +340,40 @@ Public Class dwGr
         Select Case curDirection
 
             Case Direction.Downward
-                window += 1
+                wiersz += 1
 
-                If window > wielkoscGryX - 1 Then
+                If wiersz > wielkoscGryX - 1 Then
                     Timer1.Enabled = False
                     gracz1dead = True
-                    response1 = True
+                    pozaPlansza1 = True
                 End If
-                Exit Select
 
             Case Direction.Leftward
-                pole -= 1
+                kolumna -= 1
 
-                If pole < 0 Then
+                If kolumna < 0 Then
                     Timer1.Enabled = False
                     gracz1dead = True
-                    response1 = True
+                    pozaPlansza1 = True
                 End If
-                Exit Select
 
             Case Direction.Rightward
-                pole += 1
+                kolumna += 1
 
-                If pole > wielkoscGryY - 1 Then
+                If kolumna > wielkoscGryY - 1 Then
                     Timer1.Enabled = False
                     gracz1dead = True
-                    response1 = True
+                    pozaPlansza1 = True
                 End If
-                Exit Select
 
             Case Direction.Upward
-                window -= 1
+                wiersz -= 1
 
-                If window < 0 Then
+                If wiersz < 0 Then
                     Timer1.Enabled = False
                     gracz1dead = True
-                    response1 = True
+                    pozaPlansza1 = True
                 End If
-                Exit Select
 
             Case Direction.Pauza
                 PAUZA = True
@@ -394,47 +386,43 @@ Public Class dwGr
         Select Case curDirectionGracz2
 
             Case DirectionGracz2.Downward
-                windowGracz2 += 1
+                wierszGracz2 += 1
 
-                If windowGracz2 > wielkoscGryX - 1 Then
+                If wierszGracz2 > wielkoscGryX - 1 Then
                     Timer1.Enabled = False
                     gracz2dead = True
-                    response2 = True
+                    pozaPlansza2 = True
 
                 End If
-                Exit Select
 
             Case DirectionGracz2.Leftward
-                poleGracz2 -= 1
+                kolumnaGracz2 -= 1
 
-                If poleGracz2 < 0 Then
+                If kolumnaGracz2 < 0 Then
                     Timer1.Enabled = False
                     gracz2dead = True
-                    response2 = True
+                    pozaPlansza2 = True
                 End If
-                Exit Select
 
             Case DirectionGracz2.Rightward
-                poleGracz2 += 1
+                kolumnaGracz2 += 1
 
-                If poleGracz2 > wielkoscGryY - 1 Then
+                If kolumnaGracz2 > wielkoscGryY - 1 Then
                     Timer1.Enabled = False
                     gracz2dead = True
-                    response2 = True
+                    pozaPlansza2 = True
 
                 End If
-                Exit Select
 
             Case DirectionGracz2.Upward
-                windowGracz2 -= 1
+                wierszGracz2 -= 1
 
-                If windowGracz2 < 0 Then
+                If wierszGracz2 < 0 Then
                     Timer1.Enabled = False
                     gracz2dead = True
-                    response2 = True
+                    pozaPlansza2 = True
 
                 End If
-                Exit Select
 
             Case DirectionGracz2.Pauza
                 PAUZAGracza2 = True
@@ -446,30 +434,30 @@ Public Class dwGr
         ' If not, get the rectangle at the front of the
         ' snake and update the snake's data
 
-        If response2 = False Then
+        If pozaPlansza2 = False Then
 
             ' Player 2 is resolved before player 1, and its new head is marked occupied before
             ' player 1 is checked. If both heads enter the same cell, only player 1 dies.
-            If zajetepola(windowGracz2, poleGracz2) = True And PAUZAGracza2 = False Then
+            If zajetepola(wierszGracz2, kolumnaGracz2) = True And PAUZAGracza2 = False Then
                 Timer1.Enabled = False
                 gracz2dead = True
             End If
-            If przeszkody(windowGracz2, poleGracz2) = True Then
+            If przeszkody(wierszGracz2, kolumnaGracz2) = True Then
                 Timer1.Enabled = False
                 gracz2dead = True
             End If
 
             If PAUZAGracza2 = False Then
-                movingRectGracz2 = pola(windowGracz2, poleGracz2)
-                movingObjectGracz2.x = windowGracz2
-                movingObjectGracz2.y = poleGracz2
+                movingRectGracz2 = pola(wierszGracz2, kolumnaGracz2)
+                movingObjectGracz2.x = wierszGracz2
+                movingObjectGracz2.y = kolumnaGracz2
                 movingObjectGracz2.rect = movingRectGracz2
-                zajetepola(windowGracz2, poleGracz2) = True
+                zajetepola(wierszGracz2, kolumnaGracz2) = True
 
             Else
                 ' Pauza only holds before the first key, when every segment shares the start cell.
                 ' The head stays on it, which is no collision, and the cell stays occupied.
-                zajetepola(windowGracz2, poleGracz2) = True
+                zajetepola(wierszGracz2, kolumnaGracz2) = True
             End If
 
             snakeGracz2.Add(movingObjectGracz2, , 1)
@@ -477,7 +465,7 @@ Public Class dwGr
             ' GRACZ 2
             ' Did the snake reach the token?
 
-            If pola(windowGracz2, poleGracz2).Location = token.Location Then
+            If pola(wierszGracz2, kolumnaGracz2).Location = token.Location Then
                 punktyGracz2 += 1
                 movingObjectGracz2.rect = pola(movingObjectGracz2.x, movingObjectGracz2.y)
                 D.FillRectangle(backBrush, movingObjectGracz2.rect)
@@ -504,27 +492,27 @@ Public Class dwGr
         ' If not, get the rectangle at the front of the
         ' snake and update the snake's data
 
-        If response1 = False Then
+        If pozaPlansza1 = False Then
 
-            If zajetepola(window, pole) = True And PAUZA = False Then
+            If zajetepola(wiersz, kolumna) = True And PAUZA = False Then
                 Timer1.Enabled = False
                 gracz1dead = True
             End If
-            If przeszkody(window, pole) = True Then
+            If przeszkody(wiersz, kolumna) = True Then
                 Timer1.Enabled = False
                 gracz1dead = True
             End If
 
             If PAUZA = False Then
-                movingRect = pola(window, pole)
-                movingObject.x = window
-                movingObject.y = pole
+                movingRect = pola(wiersz, kolumna)
+                movingObject.x = wiersz
+                movingObject.y = kolumna
                 movingObject.rect = movingRect
-                zajetepola(window, pole) = True
+                zajetepola(wiersz, kolumna) = True
 
             Else
                 ' Same as for player 2: the paused snake's shared start cell stays occupied.
-                zajetepola(window, pole) = True
+                zajetepola(wiersz, kolumna) = True
             End If
 
             snake.Add(movingObject, , 1)
@@ -532,7 +520,7 @@ Public Class dwGr
             ' GRACZ 1
             ' Did the snake reach the token?
 
-            If pola(window, pole).Location = token.Location Then
+            If pola(wiersz, kolumna).Location = token.Location Then
                 punkty += 1
                 movingObject.rect = pola(movingObject.x, movingObject.y)
                 D.FillRectangle(backBrush, movingObject.rect)
@@ -563,10 +551,8 @@ Public Class dwGr
 
                 End If
                 If token = pola(c, i) Then
-                    Dim kolor As Color
                     ' A new random colour each frame makes the token blink.
-                    kolor = migajacykolor()
-                    D.FillRectangle(New SolidBrush(kolor), pola(c, i))
+                    D.FillRectangle(New SolidBrush(migajacykolor()), pola(c, i))
                 End If
             Next
         Next
@@ -585,7 +571,7 @@ Public Class dwGr
         D.FillRectangle(New SolidBrush(movingObjectGracz2.KolorWeza), movingObjectGracz2.rect)
         D.Dispose()
         ' This equals 200 minus the interval, e.g. 150 ms gives 50 and 80 ms gives 120.
-        snakeSpeed = 100.0# + (100 - Timer1.Interval) / 100.0# * 100.0#
+        snakeSpeed = 100 + (100 - Timer1.Interval) / 100 * 100
         Me.Text = "Gracz1 punkty: " & punkty.ToString() & " | Gracz2 punkty: " & punktyGracz2.ToString()
 
         ' On a finished game the new frame is not shown and the timer stays off. Yes calls
@@ -597,8 +583,6 @@ Public Class dwGr
                 Windows.Forms.DialogResult.Yes Then
                 initialize()
 
-            Else
-
             End If
 
 
@@ -608,8 +592,6 @@ Public Class dwGr
                 MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = _
                 Windows.Forms.DialogResult.Yes Then
                 initialize()
-            Else
-
             End If
 
 
@@ -620,24 +602,18 @@ Public Class dwGr
                     MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = _
                     Windows.Forms.DialogResult.Yes Then
                     initialize()
-                Else
-
                 End If
             ElseIf punkty < punktyGracz2 Then
                 If MessageBox.Show("Wygrał Gracz 2, czy chcesz zagrać jeszcze raz?", "Gra skończona!", _
                     MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = _
                     Windows.Forms.DialogResult.Yes Then
                     initialize()
-                Else
-
                 End If
             Else
                 If MessageBox.Show("Remis, czy chcesz zagrać jeszcze raz?", "Gra skończona!", _
                     MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = _
                     Windows.Forms.DialogResult.Yes Then
                     initialize()
-                Else
-
                 End If
             End If
         Else
@@ -674,7 +650,6 @@ Public Class dwGr
                             jestemWruch = True
                         End If
                     End If
-                    Exit Select
 
                 Case kc.ConvertFromString(menuForma.Gracz1left)
                     If (curDirection <> Direction.Leftward) And (curDirection <> Direction.Rightward) Then
@@ -683,7 +658,6 @@ Public Class dwGr
                             jestemWruch = True
                         End If
                     End If
-                    Exit Select
 
                 Case kc.ConvertFromString(menuForma.Gracz1right)
                     If (curDirection <> Direction.Rightward) And (curDirection <> Direction.Leftward) Then
@@ -692,7 +666,6 @@ Public Class dwGr
                             jestemWruch = True
                         End If
                     End If
-                    Exit Select
 
                 Case kc.ConvertFromString(menuForma.Gracz1Up)
                     If (curDirection <> Direction.Upward) And (curDirection <> Direction.Downward) Then
@@ -701,7 +674,6 @@ Public Class dwGr
                             jestemWruch = True
                         End If
                     End If
-                    Exit Select
 
                 Case kc.ConvertFromString(menuForma.Gracz2down)
                     If (curDirectionGracz2 <> DirectionGracz2.Downward) And (curDirectionGracz2 <> DirectionGracz2.Upward) Then
@@ -710,7 +682,6 @@ Public Class dwGr
                             jestemWruch2 = True
                         End If
                     End If
-                    Exit Select
 
                 Case kc.ConvertFromString(menuForma.Gracz2left)
                     If (curDirectionGracz2 <> DirectionGracz2.Leftward) And (curDirectionGracz2 <> DirectionGracz2.Rightward) Then
@@ -719,7 +690,6 @@ Public Class dwGr
                             jestemWruch2 = True
                         End If
                     End If
-                    Exit Select
 
                 Case kc.ConvertFromString(menuForma.Gracz2right)
                     If (curDirectionGracz2 <> DirectionGracz2.Rightward) And (curDirectionGracz2 <> DirectionGracz2.Leftward) Then
@@ -729,7 +699,6 @@ Public Class dwGr
                             jestemWruch2 = True
                         End If
                     End If
-                    Exit Select
 
                 Case kc.ConvertFromString(menuForma.Gracz2Up)
                     If (curDirectionGracz2 <> DirectionGracz2.Upward) And (curDirectionGracz2 <> DirectionGracz2.Downward) Then
@@ -762,10 +731,7 @@ Public Class dwGr
     Private rand As New Random()
 
     Private Function migajacykolor() As Color
-        Dim liczba As Integer
-        liczba = rand.Next(0, 9)
-
-        Select Case liczba
+        Select Case rand.Next(0, 9)
             Case 0
                 Return Color.Yellow
             Case 1
@@ -806,10 +772,10 @@ Public Class dwGr
             ' starts.
             ReDim przeszkody(wielkoscGryX, wielkoscGryY)
 
-            class1.scenariszeZwyboru(przeszkody, ComboBox1.SelectedItem.ToString)
+            scenariusze.scenariszeZwyboru(przeszkody, ComboBox1.SelectedItem.ToString)
             ' Preview cell size comes from the panel height, e.g. 240 / 20 = 12 px. Row x runs
             ' down and column y across, as on the board.
-            Dim szerokosc As Integer = CInt(DoubleBufferPanel1.Height / wielkoscGryY)
+            Dim szerokosc As Integer = DoubleBufferPanel1.Height / wielkoscGryY
             Dim PlanszaGlowna2 As New Bitmap(240, 240)
             Dim D As Graphics = Graphics.FromImage(PlanszaGlowna2)
 
