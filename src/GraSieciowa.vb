@@ -134,13 +134,11 @@ Public Class GraSieciowa
                 Dim tIpEndPoint As New System.Net.IPEndPoint(IPAddress.Any, gport)
                 gListeningSocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
                 gListeningSocket.Bind(tIpEndPoint)
-                Dim TextBoxAsInt As Integer = 1000
-                gListeningSocket.Listen(TextBoxAsInt)
+                gListeningSocket.Listen(1000)
 
             Else
 
-                Dim TextBoxAsInt As Integer = 1000
-                gListeningSocket.Listen(TextBoxAsInt)
+                gListeningSocket.Listen(1000)
 
             End If
             gListening = True
@@ -185,7 +183,6 @@ Public Class GraSieciowa
 
         'Timeoutsek jest musi być
         Dim tTimeoutAsInt As Integer = 500
-        Dim ReceiveBufferSizeAsInt As Integer = 1024
 
 
         Using tSocket As New System.Net.Sockets.Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
@@ -209,10 +206,7 @@ Public Class GraSieciowa
         End Using
 
     End Sub
-    Private Sub ReceiveBackground(ByVal test As System.Net.Sockets.Socket)
-
-
-        Dim tSocket As System.Net.Sockets.Socket = test
+    Private Sub ReceiveBackground(ByVal tSocket As System.Net.Sockets.Socket)
 
 
         Dim tTimeoutAsInt As Integer = 500
@@ -254,7 +248,6 @@ Public Class GraSieciowa
 
         Dim tSentOrReceivedData As New SentOrReceivedData
         tSentOrReceivedData.ActualBytes = tReceivedBytes
-        Dim tReceivedBytesRefInParam As Byte() = tReceivedBytes
 
 
         'Inform the GUI thread
@@ -266,10 +259,8 @@ Public Class GraSieciowa
 
             ' The echo goes back on the same connection. wyslijwiadomosc closes its end right
             ' after sending, so a failing echo just closes this socket.
-            tSocket.Send(tReceivedBytesRefInParam)
+            tSocket.Send(tReceivedBytes)
 
-            tSentOrReceivedData = New SentOrReceivedData
-            tSentOrReceivedData.ActualBytes = tReceivedBytesRefInParam
             tSocket.Close()
         Catch ex As Exception
             If tSocket.Connected = True Then tSocket.Close()
@@ -316,7 +307,7 @@ Public Class GraSieciowa
     Private Sub ReportDoneReceiving(ByVal pArg As Object)
 
 
-        Dim tReceivedData As SentOrReceivedData = CType(pArg, SentOrReceivedData)
+        Dim tReceivedData As SentOrReceivedData = pArg
         Dim ReceivedBytesAsByte As Byte() = tReceivedData.ActualBytes
         Dim FinalString As String = ""
 
@@ -577,7 +568,7 @@ Public Class GraSieciowa
 
 
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub GraSieciowa_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         startserver()
 
@@ -686,8 +677,6 @@ Public Class GraSieciowa
             ReDim przeszkody(wielkoscGryX, wielkoscGryY)
 
 
-            Dim SizeX As Integer = 0
-            Dim SizeY As Integer = 0
 
             For wsp1 = 0 To wielkoscGryY - 1
                 For wsp2 = 0 To wielkoscGryX - 1
@@ -720,8 +709,6 @@ Public Class GraSieciowa
             ReDim zajetepola(wielkoscGryX, wielkoscGryY)
             ReDim przeszkody(wielkoscGryX, wielkoscGryY)
 
-            Dim SizeX As Integer = 0
-            Dim SizeY As Integer = 0
 
             For wsp1 = 0 To wielkoscGryY - 1
                 For wsp2 = 0 To wielkoscGryX - 1
@@ -817,8 +804,6 @@ idz:
         ReDim pola(wielkoscGryX, wielkoscGryY)
         ReDim zajetepola(wielkoscGryX, wielkoscGryY)
 
-        Dim SizeX As Integer = 0
-        Dim SizeY As Integer = 0
 
         For wsp1 = 0 To wielkoscGryY - 1
             For wsp2 = 0 To wielkoscGryX - 1
@@ -872,23 +857,19 @@ idz:
         Dim oStr As structSnakeGracz2
         snakeGracz2 = New Collection
 
-        Dim p As Point
-
-        Dim viStartY As Integer = wielkoscGryX - 3
-        Dim viStartX As Integer = wielkoscGryY - 3
-
-        p = New Point(viStartY, viStartX)
+        Dim viStartX As Integer = wielkoscGryX - 3
+        Dim viStartY As Integer = wielkoscGryY - 3
 
         For i = 1 To INITIAL_SNAKE_RECT_COUNT
-            oStr.rect = pola(viStartY, viStartX)
-            oStr.x = viStartY
-            oStr.y = viStartX
+            oStr.rect = pola(viStartX, viStartY)
+            oStr.x = viStartX
+            oStr.y = viStartY
             oStr.KolorWeza = kolorwGracz2
             snakeGracz2.Add(oStr)
 
         Next
 
-        zajetepola(viStartY, viStartX) = True
+        zajetepola(viStartX, viStartY) = True
 
 
         snakeLengthGracz2 = INITIAL_SNAKE_RECT_COUNT
@@ -903,24 +884,20 @@ idz:
         Dim oStr As structSnake
         snake = New Collection
 
-        Dim p As Point
-
-        Dim viStartY As Integer = 3
         Dim viStartX As Integer = 3
-
-        p = New Point(viStartY, viStartX)
+        Dim viStartY As Integer = 3
 
         For i = 1 To INITIAL_SNAKE_RECT_COUNT
-            oStr.rect = pola(viStartY, viStartX)
-            oStr.x = viStartY
-            oStr.y = viStartX
+            oStr.rect = pola(viStartX, viStartY)
+            oStr.x = viStartX
+            oStr.y = viStartY
             oStr.KolorWeza = kolorw
 
             snake.Add(oStr)
 
         Next
 
-        zajetepola(viStartY, viStartX) = True
+        zajetepola(viStartX, viStartY) = True
 
 
         snakeLength = INITIAL_SNAKE_RECT_COUNT
@@ -1234,8 +1211,7 @@ idz:
                 ' The token is redrawn in a random color each tick, so it flickers. Before
                 ' setToken it is an empty rectangle that matches no cell.
                 If token = pola(vix, viy) Then
-                    Dim kolorm As Color = migajacykolor()
-                    gfx.FillRectangle(New SolidBrush(kolorm), pola(vix, viy))
+                    gfx.FillRectangle(New SolidBrush(migajacykolor()), pola(vix, viy))
 
                 End If
             Next
@@ -1568,8 +1544,7 @@ idz:
 
                 End If
                 If token = pola(vix, viy) Then
-                    Dim kolorm As Color = migajacykolor()
-                    gfx.FillRectangle(New SolidBrush(kolorm), pola(vix, viy))
+                    gfx.FillRectangle(New SolidBrush(migajacykolor()), pola(vix, viy))
 
                 End If
             Next
@@ -1847,7 +1822,6 @@ idz:
 
         token = pola(wsp1, wsp2)
         wyslijwiadomosc("token#" & wsp1.ToString & "#" & wsp2.ToString)
-        Exit Sub
 
     End Sub
     Private Function migajacykolor() As Color
@@ -1884,7 +1858,7 @@ idz:
     ''' <summary>
     ''' Stops listening, then shows tcpip again.
     ''' </summary>
-    Private Sub dwGr_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub GraSieciowa_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         gStopListening = True
 
         StopListening()
