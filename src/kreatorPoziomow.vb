@@ -54,8 +54,6 @@ Public Class kreatorPoziomow
     ''' panel ends up at exactly that pixel size.
     ''' </summary>
     Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox1.SelectedIndexChanged
-        Dim Szerradoj As Integer = Me.Width
-        Dim Wyskradoj As Integer = Me.Height
         Select Case ComboBox1.SelectedIndex
             Case 0
                 ' This must run before initRectangles, which sizes its bitmap from the panel's
@@ -306,7 +304,7 @@ Public Class kreatorPoziomow
             For col As Integer = 0 To COLUMN_COUNT - 1
                 For rw As Integer = 0 To ROW_COUNT - 1
                     If (pola(rw, col).Location.X <= e.X And pola(rw, col).Location.X + pola(rw, col).Width >= e.X) AndAlso (pola(rw, col).Location.Y <= e.Y And pola(rw, col).Location.Y + pola(rw, col).Height >= e.Y) Then
-                        Dim cursorKwadracik As Bitmap = New Bitmap(19, 19)
+                        Dim cursorKwadracik As Bitmap = New Bitmap(wielkoscpolaGlowna, wielkoscpolaGlowna)
                         Dim brusz As Graphics = Graphics.FromImage(cursorKwadracik)
                         brusz.FillRectangle(New SolidBrush(Color.White), 0, 0, cursorKwadracik.Width, cursorKwadracik.Height)
                         grafikaplanszy.DrawImage(cursorKwadracik, pola(rw, col))
@@ -511,7 +509,6 @@ Public Class kreatorPoziomow
     ''' Fills ComboBox2 with every .csv or .txt file in the poziomy folder.
     ''' </summary>
     Public Sub scenarisze()
-        Dim components As String = ""
         Dim ox As System.IO.DirectoryInfo = New System.IO.DirectoryInfo(My.Application.Info.DirectoryPath & "\poziomy")
         Dim f As System.IO.FileInfo
         For Each f In ox.GetFiles("*.*")
@@ -550,8 +547,6 @@ Public Class kreatorPoziomow
         Dim lines As String() = System.IO.File.ReadAllLines(sciezka)
         ' This local shadows the field of the same name. The field keeps its value.
         Dim rodzaj As Integer = lines(0)
-        Dim Szerradoj As Integer = Me.Width
-        Dim Wyskradoj As Integer = Me.Height
         ' A size index outside 0..4 matches no case, so the previous grid dimensions stay in
         ' place.
         Select Case rodzaj
