@@ -92,6 +92,12 @@ Public Class Form1
         initialize()
     End Sub
 
+    ' Mono gives the focus back to the hidden Start button when a message box is answered with the
+    ' mouse; the form takes it, so that the keys reach main_KeyDown.
+    Private Sub Button1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.GotFocus
+        If Panel1.Visible = False Then MyBase.Focus()
+    End Sub
+
     ''' <summary>
     ''' This resets the direction to Pauza, so every round starts still until a direction key is
     ''' pressed.

@@ -848,6 +848,12 @@ idz:
 
         initialize()
     End Sub
+
+    ' Mono gives the focus back to the hidden Start button when a message box is answered with the
+    ' mouse; the form takes it, so that the keys reach main_KeyDown.
+    Private Sub Button1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.GotFocus
+        If Panel1.Visible = False Then Me.Focus()
+    End Sub
     ''' <summary>
     ''' Player two starts three cells in from the far corner, e.g. 17,17 on a 20 x 20 board and row
     ''' 37, column 57 on 40 x 60. Like player one, all its segments share that cell.

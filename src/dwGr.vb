@@ -212,6 +212,12 @@ Public Class dwGr
 
     End Sub
 
+    ' Mono gives the focus back to the hidden Start button when a message box is answered with the
+    ' mouse; the form takes it, so that the keys reach main_KeyDown.
+    Private Sub Button1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.GotFocus
+        If Panel1.Visible = False Then Me.Focus()
+    End Sub
+
     Private Sub initSnakeGracz2()
         snakeGracz2 = New Collection()
 
